@@ -91,6 +91,7 @@ Public Class ProcessVersionInfoExplorer
             'SystemとIdle プロセスは除外します
             If myProcess.ProcessName = "System" Or myProcess.ProcessName = "Idle" Then
                 ' These two are skipped before any module lookup is attempted.
+                myProcess.Dispose()
                 Continue For
             End If
 
@@ -158,6 +159,9 @@ Public Class ProcessVersionInfoExplorer
                     ProcesPriority(ProcessCounter) = ProcessItemPriority
                 End If
             End If
+
+            'プロセスのハンドルを解放する
+            myProcess.Dispose()
         Next
 
     End Sub
@@ -530,7 +534,7 @@ Public Class ProcessVersionInfoExplorer
 
             'CSVタイトル行の書込み書込み
             Dim SaveProcessData As String = ""
-            SaveProcessData = SaveProcessData & """イメージ名"",""パス"",""PID"",""優先度"",""ファイルサイズ"",""説明"",""ファイルバージョン"",""会社名"",""言語"",""正式ファイル名"",""製品バージョン"",""製品名"",""内部名""," & vbCrLf
+            SaveProcessData = SaveProcessData & """イメージ名"",""パス"",""PID"",""優先度"",""ファイルサイズ"",""説明"",""ファイルバージョン"",""会社名"",""言語"",""正式ファイル名"",""製品バージョン"",""製品名"",""内部名""" & vbCrLf
 
             Dim i As Integer
             ' Uses ProcessCounter, so dropped files are written out too. The priority is converted
@@ -539,23 +543,29 @@ Public Class ProcessVersionInfoExplorer
                 'ステータス
                 Call StatusNameGet(Me.ProcesPriority(i))
 
-                SaveProcessData = SaveProcessData & """" & Me.ProcessName(i) & _
-                                                    """,""" & Me.ProcessPath(i) & _
+                SaveProcessData = SaveProcessData & """" & Replace(Me.ProcessName(i), """", """""") & _
+                                                    """,""" & Replace(Me.ProcessPath(i), """", """""") & _
                                                     """,""" & Me.ProcessID(i) & _
                                                     """,""" & StatusName & _
                                                     """,""" & Me.ProcessFileSize(i) & _
-                                                    """,""" & Me.ProcessFileDescription(i) & _
-                                                    """,""" & Me.ProcessFileVersion(i) & _
-                                                    """,""" & Me.ProcessCompanyName(i) & _
-                                                    """,""" & Me.ProcessLanguage(i) & _
-                                                    """,""" & Me.ProcessOriginalFilename(i) & _
-                                                    """,""" & Me.ProcessProductVersion(i) & _
-                                                    """,""" & Me.ProcessProductName(i) & _
-                                                    """,""" & Me.ProcessInternalName(i) & """" & vbCrLf
+                                                    """,""" & Replace(Me.ProcessFileDescription(i), """", """""") & _
+                                                    """,""" & Replace(Me.ProcessFileVersion(i), """", """""") & _
+                                                    """,""" & Replace(Me.ProcessCompanyName(i), """", """""") & _
+                                                    """,""" & Replace(Me.ProcessLanguage(i), """", """""") & _
+                                                    """,""" & Replace(Me.ProcessOriginalFilename(i), """", """""") & _
+                                                    """,""" & Replace(Me.ProcessProductVersion(i), """", """""") & _
+                                                    """,""" & Replace(Me.ProcessProductName(i), """", """""") & _
+                                                    """,""" & Replace(Me.ProcessInternalName(i), """", """""") & """" & vbCrLf
             Next i
 
             ' ファイル新規作成
-            My.Computer.FileSystem.WriteAllText(sfd.FileName, SaveProcessData, False, System.Text.Encoding.GetEncoding("Shift_JIS"))
+            Try
+                My.Computer.FileSystem.WriteAllText(sfd.FileName, SaveProcessData, False, System.Text.Encoding.GetEncoding("Shift_JIS"))
+            Catch ex As Exception
+                '保存できない時は理由を表示する
+                ToolStripStatusLabel1.Text = ex.Message
+                Exit Sub
+            End Try
 
             'メッセージを表示
             ToolStripStatusLabel1.Text = "保存されました"

@@ -80,29 +80,20 @@ Public Class ProcessVersionInfoExplorerTests
     Public Sub CsvExport_WritesEveryRowAsShiftJis()
         Dim csvPath = Path.Combine(Path.GetTempPath(), "ProcessVersionInfoExplorer-test.csv")
         File.Delete(csvPath)
-        ' 保存ダイアログが開いたら、ファイル名を入れて保存ボタンを押す
-        Dim answer As New Timer With {.Interval = 200}
-        AddHandler answer.Tick,
-            Sub()
-                For Each dialog In Application.OpenForms.Cast(Of Form).ToList()
-                    If dialog IsNot Explorer AndAlso dialog.AcceptButton IsNot Nothing Then
-                        answer.Stop()
-                        FindText(dialog, "新しいファイル.csv").Text = csvPath
-                        dialog.AcceptButton.PerformClick()
-                    End If
-                Next
-            End Sub
-        answer.Start()
-        Click("Button2")
-        answer.Dispose()
+        SaveCsv(csvPath)
 
         Dim lines = Encoding.GetEncoding("Shift_JIS").GetString(File.ReadAllBytes(csvPath)).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
-        Assert.Equal("""イメージ名"",""パス"",""PID"",""優先度"",""ファイルサイズ"",""説明"",""ファイルバージョン"",""会社名"",""言語"",""正式ファイル名"",""製品バージョン"",""製品名"",""内部名"",", lines(0))
+        Assert.Equal("""イメージ名"",""パス"",""PID"",""優先度"",""ファイルサイズ"",""説明"",""ファイルバージョン"",""会社名"",""言語"",""正式ファイル名"",""製品バージョン"",""製品名"",""内部名""", lines(0))
         Assert.Equal(ProcessVersionInfoExplorer.ProcessCounter + 1, lines.Length)
         Dim pidAndPriority = """,""" & Process.GetCurrentProcess().Id & """,""" & OwnPriorityName() & ""","""
         Assert.Contains(lines, Function(line) line.Contains(pidAndPriority))
         Assert.Equal("保存されました", Status.Text)
         File.Delete(csvPath)
+
+        ' 書けない場所を選んでも落ちず、保存されたとは表示しない
+        SaveCsv(Path.Combine(Path.GetTempPath(), "ProcessVersionInfoExplorer-missing", "test.csv"))
+        Assert.NotEqual("保存されました", Status.Text)
+        Assert.True(Explorer.Visible)
     End Sub
 
     <Fact>
@@ -129,6 +120,24 @@ Public Class ProcessVersionInfoExplorerTests
 
     Private Sub Click(name As String)
         CType(Explorer.Controls(name), Button).PerformClick()
+    End Sub
+
+    ' 保存ダイアログが開いたら、ファイル名を入れて保存ボタンを押す
+    Private Sub SaveCsv(csvPath As String)
+        Dim answer As New Timer With {.Interval = 200}
+        AddHandler answer.Tick,
+            Sub()
+                For Each dialog In Application.OpenForms.Cast(Of Form).ToList()
+                    If dialog IsNot Explorer AndAlso dialog.AcceptButton IsNot Nothing Then
+                        answer.Stop()
+                        FindText(dialog, "新しいファイル.csv").Text = csvPath
+                        dialog.AcceptButton.PerformClick()
+                    End If
+                Next
+            End Sub
+        answer.Start()
+        Click("Button2")
+        answer.Dispose()
     End Sub
 
     Private Sub Drop(ParamArray names As String())
