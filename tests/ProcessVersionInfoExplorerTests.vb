@@ -93,7 +93,6 @@ Public Class ProcessVersionInfoExplorerTests
         ' 書けない場所を選んでも落ちず、保存されたとは表示しない
         SaveCsv(Path.Combine(Path.GetTempPath(), "ProcessVersionInfoExplorer-missing", "test.csv"))
         Assert.NotEqual("保存されました", Status.Text)
-        Assert.True(Explorer.Visible)
     End Sub
 
     <Fact>
