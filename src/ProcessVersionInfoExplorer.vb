@@ -67,7 +67,7 @@ Public Class ProcessVersionInfoExplorer
         ' プロセスの取得制御
 
         'プロセス数の初期化
-        ProcessCounter = ProcessCounter - ProcessCounter
+        ProcessCounter = 0
 
         'プロセスの配列数を調整
         ReDim Me.ProcessName(ProcessCounter)                                    'イメージ名'999.exe'
