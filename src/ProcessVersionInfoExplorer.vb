@@ -174,12 +174,12 @@ Public Class ProcessVersionInfoExplorer
         ProcessItemMainModule = ""                                                  'プロセスのイメージ名'File.exe'
 
         'すべてのモジュールはthisProcess.Modules.Iteam(n)でアクセス可能
-        Dim myProcessModuleFileName As ProcessModule
+        Dim myProcessModule As ProcessModule
         ' Any exception while reading MainModule leaves the path empty, and the caller then skips
         ' this process entirely.
         Try
-            myProcessModuleFileName = ThisProcess.MainModule                        'プロセスのファイル名、ファイルパスを取得する
-            ProcessItemMainModuleFileName = myProcessModuleFileName.FileName        'プロセスのファイル名、ファイルパス'C:\Windows\System32\999.exe'
+            myProcessModule = ThisProcess.MainModule                                'プロセスのファイル名、ファイルパスを取得する
+            ProcessItemMainModuleFileName = myProcessModule.FileName                'プロセスのファイル名、ファイルパス'C:\Windows\System32\999.exe'
         Catch ex As Exception
             ProcessItemMainModuleFileName = ""                                      'プロセスの取得ができない場合は初期化
             If Err.Number <> 5 Then
