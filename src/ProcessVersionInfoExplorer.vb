@@ -380,26 +380,26 @@ Public Class ProcessVersionInfoExplorer
 
         Try
             'バージョン情報の取得
-            Dim FileInfo As System.Diagnostics.FileVersionInfo
+            Dim VersionInfo As System.Diagnostics.FileVersionInfo
             ' A missing or unreadable file ends up in the catch below.
-            FileInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(ProcessPath(i))
+            VersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(ProcessPath(i))
 
             'ファイルの説明
-            ProcessFileDescription(i) = FileInfo.FileDescription
+            ProcessFileDescription(i) = VersionInfo.FileDescription
             'ファイルのバージョン
-            ProcessFileVersion(i) = FileInfo.FileVersion
+            ProcessFileVersion(i) = VersionInfo.FileVersion
             '会社名
-            ProcessCompanyName(i) = FileInfo.CompanyName
+            ProcessCompanyName(i) = VersionInfo.CompanyName
             'ファイルの言語方式
-            ProcessLanguage(i) = FileInfo.Language
+            ProcessLanguage(i) = VersionInfo.Language
             '本来のファイル名
-            ProcessOriginalFilename(i) = CStr(FileInfo.OriginalFilename)
+            ProcessOriginalFilename(i) = VersionInfo.OriginalFilename
             '製品のバージョン
-            ProcessProductVersion(i) = FileInfo.ProductVersion
+            ProcessProductVersion(i) = VersionInfo.ProductVersion
             '製品の名前
-            ProcessProductName(i) = FileInfo.ProductName
+            ProcessProductName(i) = VersionInfo.ProductName
             '内部名
-            ProcessInternalName(i) = FileInfo.InternalName
+            ProcessInternalName(i) = VersionInfo.InternalName
 
         Catch ex As Exception
             ProcessFileDescription(i) = ""                                          'ファイルの説明
